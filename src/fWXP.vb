@@ -1,0 +1,312 @@
+Imports System.IO
+Imports System.Net
+Imports System.Xml
+Imports System.Threading
+Imports OpenNETCF.Windows.Forms
+Imports OpenNETCF.Threading
+
+
+Public Class fWXP
+
+    ''' <summary>
+    ''' Both paths are appended to the executable's folder set in fMain_Load.
+    ''' </summary>
+    Private Const _XmlFile As String = "\Settings.xml"
+    Private Const _physicalFile As String = "\temp.jpg"
+    Private _AppPath As String
+    Private _fn As String = ""
+    Private _success As Integer = 0
+    Private _error As Integer = 0
+    Private _downloadThread As Thread2
+    Public Shared _settings As New System.Collections.Hashtable
+
+    Public Function downloadFile(ByVal filename As String) As Boolean
+        Dim request As HttpWebRequest
+        Dim response As HttpWebResponse
+        ' Created before the request, so a failed download still leaves an empty or partial file,
+        ' which GrabNewImage then fails to decode and marks red.
+        Dim geo = New FileStream(_AppPath & _physicalFile, FileMode.Create)
+        ' A VB array bound is the upper index, so this holds 1025 bytes; reads only use the first
+        ' 1024.
+        Dim buffer As Byte() = New Byte(1024) {}
+        Dim read As Integer = -1
+        Dim writeOrig As Integer = 0
+
+        Try
+            request = HttpWebRequest.Create(filename)
+            ' Auth is on for "1" or "true" in any case. A missing doAuth key throws here and is
+            ' counted as an error.
+            If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
+                Dim credCache As New System.Net.NetworkCredential(_settings("authUsername"), _settings("authPassword"))
+                request.Credentials = credCache
+            End If
+            request.Timeout = 6500
+            response = request.GetResponse
+            Dim newPhone = New System.IO.BinaryReader(response.GetResponseStream)
+            ' Read returns 0 only at end of stream. Starting read at -1 makes the loop run at
+            ' least once.
+            While read <> 0
+                read = newPhone.Read(buffer, 0, 1024)
+                If read > 0 Then
+                    Try
+                        geo.Write(buffer, 0, read)
+                        writeOrig = writeOrig + read
+                    Catch ex As Exception
+                        MessageBox.Show(String.Format("error @ {0} bytes...", writeOrig.ToString))
+                    End Try
+                End If
+            End While
+            newPhone.Close()
+            _success = _success + 1
+            Return True
+        Catch ex As Exception
+            _error = _error + 1
+        Finally
+            geo.Close()
+            response = Nothing
+            request = Nothing
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Reads and discards the response body. Returns True only when the whole body was read.
+    ''' </summary>
+    Public Function SendCommand(ByVal filename As String) As Boolean
+        Dim buffer As Byte() = New Byte(1024) {}
+        Dim read As Integer = -1
+        Dim request As HttpWebRequest
+        Dim response As HttpWebResponse
+        Dim writeOrig As Integer = 0
+        Dim state As Boolean = False
+
+        Cursor.Current = Cursors.WaitCursor
+        Try
+            ' filename is a path and query appended to host:port.
+            request = HttpWebRequest.Create("http://" & Me.edHost.Text & ":" & Me.edPort.Text & filename)
+            If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
+                Dim credCache As New System.Net.NetworkCredential(_settings("authUsername"), _settings("authPassword"))
+                request.Credentials = credCache
+                request.Credentials = credCache
+            End If
+            request.Timeout = 2500
+            response = request.GetResponse
+            Dim newPhone = New System.IO.BinaryReader(response.GetResponseStream)
+            While read <> 0
+                read = newPhone.Read(buffer, 0, 1024)
+                If read > 0 Then
+                    Try
+                        writeOrig = writeOrig + read
+                    Catch ex As Exception
+                        MessageBox.Show(String.Format("error @ {0} bytes...", writeOrig.ToString))
+                    End Try
+                End If
+            End While
+            newPhone.Close()
+            _success = _success + 1
+            state = True
+        Catch ex As Exception
+            _error = _error + 1
+        Finally
+            response = Nothing
+            request = Nothing
+        End Try
+        Cursor.Current = Cursors.Default
+        Me.lbStatus.Text = String.Format("Success : {0} Errors : {1}", _success, _error)
+        ' Lets the status label repaint before control returns to the caller.
+        Application2.DoEvents()
+        Return state
+    End Function
+
+    Private Sub GrabNewImage()
+        _fn = "http://" & Me.edHost.Text & ":" & Me.edPort.Text & "/cam_" & Me.edCamNum.Text & ".jpg"
+        _downloadThread = New Thread2(AddressOf ThreadedDownload)
+        _downloadThread.Start()
+        ' Blocks until the download thread ends, pumping messages every 10 ms so the form stays
+        ' responsive.
+        While (Not (_downloadThread) Is Nothing)
+            If _downloadThread.IsAlive Then
+                Application2.DoEvents()
+                Thread.Sleep(10)
+            Else
+                _downloadThread = Nothing
+            End If
+        End While
+        If File.Exists(_AppPath & _physicalFile) Then
+            Try
+                picDisplay.Image = New Bitmap(_AppPath & _physicalFile)
+                ' Colours only toggle between Gainsboro and red, so the initial WhiteSmoke stays
+                ' until the form is changed elsewhere.
+                If picDisplay.BackColor = Color.Red Then
+                    picDisplay.BackColor = Color.Gainsboro
+                End If
+            Catch
+
+                If picDisplay.BackColor = Color.Gainsboro Then
+                    picDisplay.BackColor = Color.Red
+                End If
+            End Try
+            ' A failed delete is ignored; the next download opens the file with FileMode.Create
+            ' and overwrites it.
+            Try
+                File.Delete(_AppPath & _physicalFile)
+            Catch
+            End Try
+        End If
+        lbLastRun.Text = DateTime.Now.ToString
+        lbStatus.Text = String.Format("Success : {0} Errors : {1}", _success, _error)
+        Application2.DoEvents()
+        ' The timer is re-armed only after a grab completes. The tick disables it first, so grabs
+        ' never overlap. With a 5 ms interval, the next grab starts almost at once.
+        If cbAutomatic.Checked Then tmRefresher.Enabled = True
+    End Sub
+
+    Private Sub ThreadedDownload()
+        ' Serialises downloads, since they all share one temp file.
+        SyncLock Me
+            downloadFile(_fn)
+        End SyncLock
+    End Sub
+
+    Private Sub tmRefresher_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmRefresher.Tick
+        tmRefresher.Enabled = False
+        GrabNewImage()
+    End Sub
+
+    Private Sub cbAutomatic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbAutomatic.Click
+        ' The menu item does not toggle itself, so the click flips Checked.
+        cbAutomatic.Checked = Not cbAutomatic.Checked
+    End Sub
+
+    Private Sub mQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mQuit.Click
+        _settings("Host") = Me.edHost.Text
+        _settings("Port") = Me.edPort.Text
+        _settings("CamNum") = Me.edCamNum.Text
+        Me.SaveSettingsToXML(_AppPath & _XmlFile)
+        ' Unchecking stops GrabNewImage from re-arming the timer.
+        Me.cbAutomatic.Checked = False
+        Application.Exit()
+    End Sub
+
+    Private Sub fMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim index As Integer
+        Me.edCamNum.Items.Clear()
+        ' Camera numbers 1 to 10; index 0 selects "1".
+        For index = 1 To 10
+            Me.edCamNum.Items.Add(index.ToString)
+        Next
+        Me.edCamNum.SelectedIndex = 0
+
+        Dim myFileInfo As FileInfo = New FileInfo(OpenNETCF.Windows.Forms.Application2.ExecutablePath)
+        _AppPath = myFileInfo.DirectoryName
+
+        Dim appPath As String = _AppPath & _XmlFile
+        LoadSettingsFromXML(appPath)
+        ' The settings file must supply Host, Port and CamNum, because a missing key yields
+        ' Nothing here.
+        Me.edHost.Text = _settings("Host").ToString
+        Me.edPort.Text = _settings("Port").ToString
+        Me.edCamNum.Text = _settings("CamNum").ToString
+    End Sub
+
+    ''' <summary>
+    ''' Replaces the shared table. A missing file or malformed XML leaves it empty. Zero or several
+    ''' appsettings sections throw to the caller.
+    ''' </summary>
+    Public Shared Sub LoadSettingsFromXML(ByVal filePath As String)
+        _settings = New Hashtable()
+        Dim doc As New XmlDocument
+        Dim nodeList As XmlNodeList
+        Dim settingNodes As XmlNodeList
+        Dim node As XmlNode
+
+        Try
+            doc.Load(filePath)
+            nodeList = doc.GetElementsByTagName("appsettings")
+            If (nodeList IsNot Nothing) Then
+                If (nodeList.Count = 0) Then
+                    Throw New System.Exception("Configuration file does not contain the 'appsettings' section.")
+                End If
+                If (nodeList.Count > 1) Then
+                    Throw New System.Exception("Configuration file cannot contain more than one 'appsettings' section.")
+                End If
+
+                settingNodes = nodeList.Item(0).ChildNodes
+                If (settingNodes.Count > 0) Then
+                    For Each node In settingNodes
+                        ' Every child needs name and value attributes. A duplicate name makes
+                        ' Hashtable.Add throw.
+                        _settings.Add(node.Attributes("name").Value, node.Attributes("value").Value)
+                    Next
+                End If
+            End If
+        Catch ex As FileNotFoundException
+        Catch ex As XmlException
+        End Try
+    End Sub
+
+
+    ''' <summary>
+    ''' Rewrites the whole file, including auth credentials, in hashtable enumeration order.
+    ''' </summary>
+    Public Sub SaveSettingsToXML(ByVal filePath As String)
+        Dim appSettings As XmlElement
+        Dim configuration As XmlElement
+        Dim doc As New XmlDocument
+
+        configuration = doc.CreateElement("configuration")
+        doc.AppendChild(configuration)
+        appSettings = doc.CreateElement("appsettings")
+        configuration.AppendChild(appSettings)
+
+        Dim setting As XmlElement
+        Dim attributeValue As String
+        For Each key As String In _settings.Keys
+            attributeValue = _settings(key).ToString
+
+            setting = doc.CreateElement("setting")
+            setting.Attributes.Append(doc.CreateAttribute("name"))
+            setting.Attributes("name").Value = key
+            setting.Attributes.Append(doc.CreateAttribute("value"))
+            setting.Attributes("value").Value = attributeValue
+            appSettings.AppendChild(setting)
+        Next
+        doc.Save(filePath)
+    End Sub
+
+#Region "COMMANDS"
+
+    Private Sub pbGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbGo.Click
+        GrabNewImage()
+    End Sub
+
+    Private Sub pbRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbRight.Click
+        SendCommand("/ptz?movex=1&source=" & edCamNum.Text)
+    End Sub
+
+    Private Sub pbLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbLeft.Click
+        SendCommand("/ptz?movex=-1&source=" & edCamNum.Text)
+    End Sub
+
+    Private Sub pbBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbBottom.Click
+        SendCommand("/ptz?movey=1&source=" & edCamNum.Text)
+    End Sub
+
+    Private Sub pbTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbTop.Click
+        SendCommand("/ptz?movey=-1&source=" & edCamNum.Text)
+    End Sub
+
+    Private Sub pbPlus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbPlus.Click
+        SendCommand("/ptz?zoom=1&source=" & edCamNum.Text)
+    End Sub
+
+    Private Sub pbMinus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbMinus.Click
+        SendCommand("/ptz?zoom=- 1&source=" & edCamNum.Text)
+    End Sub
+
+    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+        fAuth.ShowDialog()
+    End Sub
+
+#End Region
+
+End Class
