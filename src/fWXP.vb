@@ -37,7 +37,7 @@ Public Class fWXP
             ' Auth is on for "1" or "true" in any case. A missing doAuth key throws here and is
             ' counted as an error.
             If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
-                Dim credCache As New System.Net.NetworkCredential(_settings("authUsername"), _settings("authPassword"))
+                Dim credCache As New System.Net.NetworkCredential(CStr(_settings("authUsername")), CStr(_settings("authPassword")))
                 request.Credentials = credCache
             End If
             request.Timeout = 6500
@@ -84,7 +84,7 @@ Public Class fWXP
             ' filename is a path and query appended to host:port.
             request = HttpWebRequest.Create("http://" & Me.edHost.Text & ":" & Me.edPort.Text & filename)
             If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
-                Dim credCache As New System.Net.NetworkCredential(_settings("authUsername"), _settings("authPassword"))
+                Dim credCache As New System.Net.NetworkCredential(CStr(_settings("authUsername")), CStr(_settings("authPassword")))
                 request.Credentials = credCache
                 request.Credentials = credCache
             End If
