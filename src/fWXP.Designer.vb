@@ -79,7 +79,7 @@ Partial Class fWXP
         '
         'picDisplay
         '
-        Me.picDisplay.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.picDisplay.BackColor = System.Drawing.Color.Gainsboro
         Me.picDisplay.Location = New System.Drawing.Point(0, 34)
         Me.picDisplay.Name = "picDisplay"
         Me.picDisplay.Size = New System.Drawing.Size(240, 180)
@@ -107,6 +107,7 @@ Partial Class fWXP
         '
         'lbStatus
         '
+        Me.lbStatus.Font = New System.Drawing.Font("Tahoma", 7.0!, System.Drawing.FontStyle.Regular)
         Me.lbStatus.Location = New System.Drawing.Point(3, 217)
         Me.lbStatus.Name = "lbStatus"
         Me.lbStatus.Size = New System.Drawing.Size(168, 13)

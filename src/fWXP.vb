@@ -11,8 +11,8 @@ Public Class fWXP
     ''' <summary>
     ''' Both paths are appended to the executable's folder set in fMain_Load.
     ''' </summary>
-    Private Const _XmlFile As String = "\Settings.xml"
-    Private Const _physicalFile As String = "\temp.jpg"
+    Private Const _XmlFile As String = "/Settings.xml"
+    Private Const _physicalFile As String = "/temp.jpg"
     Private _AppPath As String
     Private _fn As String = ""
     Private _success As Integer = 0
@@ -134,8 +134,7 @@ Public Class fWXP
         If File.Exists(_AppPath & _physicalFile) Then
             Try
                 picDisplay.Image = New Bitmap(_AppPath & _physicalFile)
-                ' Colours only toggle between Gainsboro and red, so the initial WhiteSmoke stays
-                ' until the form is changed elsewhere.
+                ' A good grab turns a failed grab's red back to Gainsboro.
                 If picDisplay.BackColor = Color.Red Then
                     picDisplay.BackColor = Color.Gainsboro
                 End If
@@ -300,7 +299,7 @@ Public Class fWXP
     End Sub
 
     Private Sub pbMinus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbMinus.Click
-        SendCommand("/ptz?zoom=- 1&source=" & edCamNum.Text)
+        SendCommand("/ptz?zoom=-1&source=" & edCamNum.Text)
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click

@@ -13,6 +13,27 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub QuitSavesWhereTheStartReads()
+        Dim path As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings.xml")
+        Dim shipped As String = File.ReadAllText(path)
+        Try
+            Using f As New fWXP
+                f.Show()
+                f.edHost.Text = "localhost"
+                f.edPort.Text = "8081"
+                f.edCamNum.Text = "3"
+                f.mQuit.PerformClick()
+            End Using
+            Using f As New fWXP
+                f.Show()
+                Assert.Equal({"localhost", "8081", "3"}, {f.edHost.Text, f.edPort.Text, f.edCamNum.Text})
+            End Using
+        Finally
+            File.WriteAllText(path, shipped)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SettingsRules()
         Dim path As String = IO.Path.GetTempFileName()
         Try
