@@ -91,4 +91,64 @@ Public Class NetworkTests
             Assert.Equal(Color.Gainsboro, f.picDisplay.BackColor)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PanTiltZoomSendCommandsForTheSelectedCamera()
+        Using camera As New FakeCamera, f As fWXP = Open(camera.Port)
+            f.edCamNum.SelectedIndex = 2
+            For Each picture As PictureBox In {f.pbRight, f.pbLeft, f.pbBottom, f.pbTop, f.pbPlus, f.pbMinus}
+                Tap(picture)
+            Next
+            Assert.Equal({"/ptz?movex=1&source=3", "/ptz?movex=-1&source=3", "/ptz?movey=1&source=3",
+                          "/ptz?movey=-1&source=3", "/ptz?zoom=1&source=3", "/ptz?zoom=-1&source=3"}, camera.Requests)
+            Assert.Equal("Success : 6 Errors : 0", f.lbStatus.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoCaptureRearmsTheTimerUntilUnchecked()
+        Using camera As New FakeCamera, f As fWXP = Open(camera.Port)
+            f.cbAutomatic.Checked = True
+            Tap(f.pbGo)
+            Assert.True(f.tmRefresher.Enabled)
+            f.tmRefresher.Enabled = False
+            f.cbAutomatic.PerformClick()
+            Assert.False(f.cbAutomatic.Checked)
+            Tap(f.pbGo)
+            Assert.False(f.tmRefresher.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CredentialsSetInTheDialogAreSentOnlyWithAuthOn()
+        Using camera As New FakeCamera, f As fWXP = Open(camera.Port)
+            camera.Demand = "cam:pw"
+            Tap(f.pbGo)
+            Assert.Equal("Success : 0 Errors : 1", f.lbStatus.Text)
+            Assert.Null(camera.Authorizations.Single)
+
+            Using dialog As New fAuth
+                dialog.Show()
+                dialog.cbAuth.Checked = True
+                dialog.tbUsername.Text = "cam"
+                dialog.tbPassword.Text = "pw"
+                dialog.btOK.PerformClick()
+            End Using
+            Assert.Equal(New Object() {"True", "cam", "pw"}, {fWXP._settings("doAuth"), fWXP._settings("authUsername"), fWXP._settings("authPassword")})
+            Tap(f.pbGo)
+            Assert.Equal("Success : 1 Errors : 1", f.lbStatus.Text)
+            Assert.Equal("Basic " & Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("cam:pw")), camera.Authorizations.Last)
+
+            Using dialog As New fAuth
+                dialog.Show()
+                dialog.cbAuth.Checked = False
+                dialog.tbUsername.Text = "other"
+                dialog.btCancel.PerformClick()
+            End Using
+            Assert.Equal(New Object() {"True", "cam"}, {fWXP._settings("doAuth"), fWXP._settings("authUsername")})
+            fWXP._settings("doAuth") = "1"
+            Tap(f.pbGo)
+            Assert.Equal("Success : 2 Errors : 1", f.lbStatus.Text)
+        End Using
+    End Sub
 End Class
