@@ -22,10 +22,8 @@ Public Class fWXP
 
     Public Function downloadFile(ByVal filename As String) As Boolean
         Dim request As HttpWebRequest
-        Dim response As HttpWebResponse
-        ' Created before the request, so a failed download still leaves an empty or partial file,
-        ' which GrabNewImage then fails to decode and marks red.
-        Dim geo = New FileStream(_AppPath & _physicalFile, FileMode.Create)
+        Dim response As HttpWebResponse = Nothing
+        Dim geo As FileStream = Nothing
         ' A VB array bound is the upper index, so this holds 1025 bytes; reads only use the first
         ' 1024.
         Dim buffer As Byte() = New Byte(1024) {}
@@ -33,6 +31,9 @@ Public Class fWXP
         Dim writeOrig As Integer = 0
 
         Try
+            ' Created before the request, so a failed download still leaves an empty or partial
+            ' file, which GrabNewImage then fails to decode and marks red.
+            geo = New FileStream(_AppPath & _physicalFile, FileMode.Create)
             request = HttpWebRequest.Create(filename)
             ' Auth is on for "1" or "true" in any case. A missing doAuth key throws here and is
             ' counted as an error.
@@ -53,16 +54,23 @@ Public Class fWXP
                         writeOrig = writeOrig + read
                     Catch ex As Exception
                         MessageBox.Show(String.Format("error @ {0} bytes...", writeOrig.ToString))
+                        Throw
                     End Try
                 End If
             End While
+            geo.Flush()
             newPhone.Close()
             _success = _success + 1
             Return True
         Catch ex As Exception
             _error = _error + 1
         Finally
-            geo.Close()
+            ' A failed flush on close still releases the file; the error was counted above.
+            Try
+                If geo IsNot Nothing Then geo.Close()
+            Catch
+            End Try
+            If response IsNot Nothing Then response.Close()
             response = Nothing
             request = Nothing
         End Try
@@ -75,7 +83,7 @@ Public Class fWXP
         Dim buffer As Byte() = New Byte(1024) {}
         Dim read As Integer = -1
         Dim request As HttpWebRequest
-        Dim response As HttpWebResponse
+        Dim response As HttpWebResponse = Nothing
         Dim writeOrig As Integer = 0
         Dim state As Boolean = False
 
@@ -107,6 +115,7 @@ Public Class fWXP
         Catch ex As Exception
             _error = _error + 1
         Finally
+            If response IsNot Nothing Then response.Close()
             response = Nothing
             request = Nothing
         End Try
@@ -133,7 +142,9 @@ Public Class fWXP
         End While
         If File.Exists(_AppPath & _physicalFile) Then
             Try
+                Dim previous As Image = picDisplay.Image
                 picDisplay.Image = New Bitmap(_AppPath & _physicalFile)
+                If previous IsNot Nothing Then previous.Dispose()
                 ' A good grab turns a failed grab's red back to Gainsboro.
                 If picDisplay.BackColor = Color.Red Then
                     picDisplay.BackColor = Color.Gainsboro

@@ -10,6 +10,7 @@ Friend Class FakeCamera
     Public ReadOnly Requests As New List(Of String)
     Public ReadOnly Authorizations As New List(Of String)
     Public Demand As String
+    Public Frame As Byte() = NewFrame()
     Private ReadOnly _listener As New HttpListener
 
     Public Sub New()
@@ -23,6 +24,13 @@ Friend Class FakeCamera
         probe.Start()
         FreePort = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
+    End Function
+
+    Private Shared Function NewFrame() As Byte()
+        Using frame As New Bitmap(32, 24), jpeg As New MemoryStream
+            frame.Save(jpeg, Imaging.ImageFormat.Jpeg)
+            NewFrame = jpeg.ToArray
+        End Using
     End Function
 
     Private Sub Answer(ByVal result As IAsyncResult)
@@ -42,10 +50,7 @@ Friend Class FakeCamera
             context.Response.StatusCode = 401
             context.Response.AddHeader("WWW-Authenticate", "Basic realm=""camera""")
         Else
-            Using frame As New Bitmap(32, 24), jpeg As New MemoryStream
-                frame.Save(jpeg, Imaging.ImageFormat.Jpeg)
-                context.Response.OutputStream.Write(jpeg.ToArray, 0, CInt(jpeg.Length))
-            End Using
+            context.Response.OutputStream.Write(Frame, 0, Frame.Length)
         End If
         context.Response.Close()
     End Sub
@@ -79,6 +84,7 @@ Public Class NetworkTests
             Assert.Equal("Success : 1 Errors : 0", f.lbStatus.Text)
             Assert.NotEqual("2008/01/01 00:00:00", f.lbLastRun.Text)
             Assert.Equal(Color.Gainsboro, f.picDisplay.BackColor)
+            Dim first As Image = f.picDisplay.Image
 
             f.edPort.Text = FakeCamera.FreePort().ToString
             Tap(f.pbGo)
@@ -89,6 +95,30 @@ Public Class NetworkTests
             Tap(f.pbGo)
             Assert.Equal("Success : 2 Errors : 1", f.lbStatus.Text)
             Assert.Equal(Color.Gainsboro, f.picDisplay.BackColor)
+            Assert.ThrowsAny(Of ArgumentException)(Function() first.Width)
+
+            ' A temp file that cannot be created or written is counted as an error, not a crash.
+            Dim temp As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "temp.jpg")
+            Dim url As String = "http://127.0.0.1:" & camera.Port & "/cam_1.jpg"
+            Directory.CreateDirectory(temp)
+            Try
+                Assert.False(f.downloadFile(url))
+            Finally
+                Directory.Delete(temp)
+            End Try
+            ' On a full disk a small frame fails at its flush, a large one in the loop, whose message
+            ' box the timer closes; neither keeps its connection, so the next grab still gets one.
+            Process.Start("ln", "-s /dev/full " & temp).WaitForExit()
+            Using closer As New Timer With {.Interval = 50, .Enabled = True}
+                AddHandler closer.Tick, Sub() Application.OpenForms.OfType(Of Form).Where(Function(o) o IsNot f).ToList.ForEach(Sub(o) o.Close())
+                Assert.False(f.downloadFile(url))
+                camera.Frame = New Byte(9999) {}
+                Assert.False(f.downloadFile(url))
+                Assert.False(f.downloadFile(url))
+            End Using
+            File.Delete(temp)
+            Tap(f.pbGo)
+            Assert.Equal("Success : 3 Errors : 5", f.lbStatus.Text)
         End Using
     End Sub
 
