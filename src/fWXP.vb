@@ -23,17 +23,17 @@ Public Class fWXP
     Public Function downloadFile(ByVal filename As String) As Boolean
         Dim request As HttpWebRequest
         Dim response As HttpWebResponse = Nothing
-        Dim geo As FileStream = Nothing
+        Dim tempFile As FileStream = Nothing
         ' A VB array bound is the upper index, so this holds 1025 bytes; reads only use the first
         ' 1024.
         Dim buffer As Byte() = New Byte(1024) {}
         Dim read As Integer = -1
-        Dim writeOrig As Integer = 0
+        Dim byteCount As Integer = 0
 
         Try
             ' Created before the request, so a failed download still leaves an empty or partial
             ' file, which GrabNewImage then fails to decode and marks red.
-            geo = New FileStream(_AppPath & _physicalFile, FileMode.Create)
+            tempFile = New FileStream(_AppPath & _physicalFile, FileMode.Create)
             request = HttpWebRequest.Create(filename)
             ' Auth is on for "1" or "true" in any case. A missing doAuth key throws here and is
             ' counted as an error.
@@ -43,23 +43,23 @@ Public Class fWXP
             End If
             request.Timeout = 6500
             response = request.GetResponse
-            Dim newPhone = New System.IO.BinaryReader(response.GetResponseStream)
+            Dim reader = New System.IO.BinaryReader(response.GetResponseStream)
             ' Read returns 0 only at end of stream. Starting read at -1 makes the loop run at
             ' least once.
             While read <> 0
-                read = newPhone.Read(buffer, 0, 1024)
+                read = reader.Read(buffer, 0, 1024)
                 If read > 0 Then
                     Try
-                        geo.Write(buffer, 0, read)
-                        writeOrig = writeOrig + read
+                        tempFile.Write(buffer, 0, read)
+                        byteCount = byteCount + read
                     Catch ex As Exception
-                        MessageBox.Show(String.Format("error @ {0} bytes...", writeOrig.ToString))
+                        MessageBox.Show(String.Format("error @ {0} bytes...", byteCount.ToString))
                         Throw
                     End Try
                 End If
             End While
-            geo.Flush()
-            newPhone.Close()
+            tempFile.Flush()
+            reader.Close()
             _success = _success + 1
             Return True
         Catch ex As Exception
@@ -67,7 +67,7 @@ Public Class fWXP
         Finally
             ' A failed flush on close still releases the file; the error was counted above.
             Try
-                If geo IsNot Nothing Then geo.Close()
+                If tempFile IsNot Nothing Then tempFile.Close()
             Catch
             End Try
             If response IsNot Nothing Then response.Close()
@@ -84,7 +84,7 @@ Public Class fWXP
         Dim read As Integer = -1
         Dim request As HttpWebRequest
         Dim response As HttpWebResponse = Nothing
-        Dim writeOrig As Integer = 0
+        Dim byteCount As Integer = 0
         Dim state As Boolean = False
 
         Cursor.Current = Cursors.WaitCursor
@@ -98,18 +98,18 @@ Public Class fWXP
             End If
             request.Timeout = 2500
             response = request.GetResponse
-            Dim newPhone = New System.IO.BinaryReader(response.GetResponseStream)
+            Dim reader = New System.IO.BinaryReader(response.GetResponseStream)
             While read <> 0
-                read = newPhone.Read(buffer, 0, 1024)
+                read = reader.Read(buffer, 0, 1024)
                 If read > 0 Then
                     Try
-                        writeOrig = writeOrig + read
+                        byteCount = byteCount + read
                     Catch ex As Exception
-                        MessageBox.Show(String.Format("error @ {0} bytes...", writeOrig.ToString))
+                        MessageBox.Show(String.Format("error @ {0} bytes...", byteCount.ToString))
                     End Try
                 End If
             End While
-            newPhone.Close()
+            reader.Close()
             _success = _success + 1
             state = True
         Catch ex As Exception
