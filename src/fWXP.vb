@@ -9,18 +9,18 @@ Imports OpenNETCF.Threading
 Public Class fWXP
 
     ''' <summary>
-    ''' Both paths are appended to the executable's folder set in fMain_Load.
+    ''' Both paths are appended to the executable's folder set in fWXP_Load.
     ''' </summary>
     Private Const _XmlFile As String = "/Settings.xml"
     Private Const _physicalFile As String = "/temp.jpg"
     Private _AppPath As String
-    Private _fn As String = ""
+    Private _frameUrl As String = ""
     Private _success As Integer = 0
     Private _error As Integer = 0
     Private _downloadThread As Thread2
     Public Shared _settings As New System.Collections.Hashtable
 
-    Public Function downloadFile(ByVal filename As String) As Boolean
+    Public Function downloadFile(ByVal url As String) As Boolean
         Dim request As HttpWebRequest
         Dim response As HttpWebResponse = Nothing
         Dim tempFile As FileStream = Nothing
@@ -34,7 +34,7 @@ Public Class fWXP
             ' Created before the request, so a failed download still leaves an empty or partial
             ' file, which GrabNewImage then fails to decode and marks red.
             tempFile = New FileStream(_AppPath & _physicalFile, FileMode.Create)
-            request = HttpWebRequest.Create(filename)
+            request = HttpWebRequest.Create(url)
             ' Auth is on for "1" or "true" in any case. A missing doAuth key throws here and is
             ' counted as an error.
             If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
@@ -79,7 +79,7 @@ Public Class fWXP
     ''' <summary>
     ''' Reads and discards the response body. Returns True only when the whole body was read.
     ''' </summary>
-    Public Function SendCommand(ByVal filename As String) As Boolean
+    Public Function SendCommand(ByVal pathAndQuery As String) As Boolean
         Dim buffer As Byte() = New Byte(1024) {}
         Dim read As Integer = -1
         Dim request As HttpWebRequest
@@ -89,8 +89,7 @@ Public Class fWXP
 
         Cursor.Current = Cursors.WaitCursor
         Try
-            ' filename is a path and query appended to host:port.
-            request = HttpWebRequest.Create("http://" & Me.edHost.Text & ":" & Me.edPort.Text & filename)
+            request = HttpWebRequest.Create("http://" & Me.edHost.Text & ":" & Me.edPort.Text & pathAndQuery)
             If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
                 Dim credCache As New System.Net.NetworkCredential(CStr(_settings("authUsername")), CStr(_settings("authPassword")))
                 request.Credentials = credCache
@@ -127,7 +126,7 @@ Public Class fWXP
     End Function
 
     Private Sub GrabNewImage()
-        _fn = "http://" & Me.edHost.Text & ":" & Me.edPort.Text & "/cam_" & Me.edCamNum.Text & ".jpg"
+        _frameUrl = "http://" & Me.edHost.Text & ":" & Me.edPort.Text & "/cam_" & Me.edCamNum.Text & ".jpg"
         _downloadThread = New Thread2(AddressOf ThreadedDownload)
         _downloadThread.Start()
         ' Blocks until the download thread ends, pumping messages every 10 ms so the form stays
@@ -173,7 +172,7 @@ Public Class fWXP
     Private Sub ThreadedDownload()
         ' Serialises downloads, since they all share one temp file.
         SyncLock Me
-            downloadFile(_fn)
+            downloadFile(_frameUrl)
         End SyncLock
     End Sub
 
@@ -197,7 +196,7 @@ Public Class fWXP
         Application.Exit()
     End Sub
 
-    Private Sub fMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub fWXP_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim index As Integer
         Me.edCamNum.Items.Clear()
         ' Camera numbers 1 to 10; index 0 selects "1".
@@ -209,8 +208,7 @@ Public Class fWXP
         Dim myFileInfo As FileInfo = New FileInfo(OpenNETCF.Windows.Forms.Application2.ExecutablePath)
         _AppPath = myFileInfo.DirectoryName
 
-        Dim appPath As String = _AppPath & _XmlFile
-        LoadSettingsFromXML(appPath)
+        LoadSettingsFromXML(_AppPath & _XmlFile)
         ' The settings file must supply Host, Port and CamNum, because a missing key yields
         ' Nothing here.
         Me.edHost.Text = _settings("Host").ToString
