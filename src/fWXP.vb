@@ -93,7 +93,6 @@ Public Class fWXP
             If (_settings("doAuth").ToString() = "1" Or _settings("doAuth").ToString().ToLower = "true") Then
                 Dim credCache As New System.Net.NetworkCredential(CStr(_settings("authUsername")), CStr(_settings("authPassword")))
                 request.Credentials = credCache
-                request.Credentials = credCache
             End If
             request.Timeout = 2500
             response = request.GetResponse
@@ -131,7 +130,7 @@ Public Class fWXP
         _downloadThread.Start()
         ' Blocks until the download thread ends, pumping messages every 10 ms so the form stays
         ' responsive.
-        While (Not (_downloadThread) Is Nothing)
+        While _downloadThread IsNot Nothing
             If _downloadThread.IsAlive Then
                 Application2.DoEvents()
                 Thread.Sleep(10)
@@ -205,8 +204,7 @@ Public Class fWXP
         Next
         Me.edCamNum.SelectedIndex = 0
 
-        Dim myFileInfo As FileInfo = New FileInfo(OpenNETCF.Windows.Forms.Application2.ExecutablePath)
-        _AppPath = myFileInfo.DirectoryName
+        _AppPath = New FileInfo(Application2.ExecutablePath).DirectoryName
 
         LoadSettingsFromXML(_AppPath & _XmlFile)
         ' The settings file must supply Host, Port and CamNum, because a missing key yields
